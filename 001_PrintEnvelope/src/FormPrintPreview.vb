@@ -364,7 +364,11 @@ Public Class FormPrintPreview
 
     Private Sub PrintDocumentAndClose()
         Try
+            ' Mono's PrintPreviewControl leaves its preview controller on the document; give it
+            ' back the default one so that the pages go to the printer.
+            m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
             m_Document.Print()
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MessageDialogs.ShowErrorDialog(ex)
             ' Resetting DialogResult to None keeps a modally shown form open after a failed
@@ -385,6 +389,8 @@ Public Class FormPrintPreview
             Else
                 PrintEnvelope.ApplyEnvelopePaperSize(m_Document.DefaultPageSettings, AppSettings.GetInstance().SelectedEnvelopeSize)
             End If
+            ' As in PrintDocumentAndClose: the default controller instead of Mono's preview one.
+            m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
             m_Document.Print()
         End If
     End Sub
