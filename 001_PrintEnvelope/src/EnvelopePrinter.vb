@@ -122,7 +122,7 @@ Friend Class EnvelopePrinter
 
     ''' <summary>
     ''' Places the envelope on the sheet when the printer offers no paper size matching the
-    ''' envelope. It then assumes a landscape A3 sheet (420 × 297) for C4, otherwise landscape A4
+    ''' envelope. It then assumes a landscape A3 sheet (420 × 297) for C4 and B4, otherwise landscape A4
     ''' (297 × 210). The envelope is pushed against the right edge, and LineUp picks top, middle or
     ''' bottom. For a 229 × 162 envelope on A4 the middle setting shifts it by (297 − 229, 0.5 ×
     ''' (210 − 162)) = (68, 24) mm plus pageOffset. A LineUp value outside the three cases leaves
@@ -152,7 +152,7 @@ Friend Class EnvelopePrinter
         ' not envelope custom
         If IsNothing(matchingSize) Then
 
-            If (envelopeKind = PrintEnvelope.EnvelopeSize.EnvelopeC4 Or envelopeKind = PrintEnvelope.EnvelopeSize.EnvelopeC4) Then
+            If (envelopeKind = PrintEnvelope.EnvelopeSize.EnvelopeC4 Or envelopeKind = PrintEnvelope.EnvelopeSize.EnvelopeB4) Then
                 pageHeight = 297 : pageWidth = 420
             Else
                 pageHeight = 210 : pageWidth = 297
