@@ -1,0 +1,98 @@
+Imports PrintEnvelope.PrintEnvelope
+
+Public Class PrintTests
+
+    Public Sub New()
+        AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.EnvelopeE65
+    End Sub
+
+    Private Shared Function TwoAddresses() As PrintEnvelopeData()
+        Dim data() As PrintEnvelopeData = Ui.Samples(2)
+        data(1).ToName = "Петров Пётр"
+        data(1).ToAddr = "Садовая улица"
+        data(1).FromName = "Иванов Иван"
+        data(1).FromAddr = "Тула"
+        Return data
+    End Function
+
+    <Fact>
+    Public Sub PrintNowPrintsEveryEnvelopeAndCloses()
+        Dim before() As String = Ui.PdfFiles()
+        Dim preview As FormPrintPreview = Nothing
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                preview = p
+                Ui.Click(p, 0)
+            End Sub)
+        ShowPrintPreview(Nothing, TwoAddresses())
+        Assert.Equal(DialogResult.OK, preview.DialogResult)
+        Dim text As String = Ui.NewPdfText(before)
+        Assert.Equal(2, Ui.PageCount(text))
+        For Each word As String In {"Мое", "имя", "Мой", "Его", "адрес", "Петров", "Пётр", "Садовая", "Иванов", "Тула"}
+            Assert.Contains(word, text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FailedPrintShowsTheErrorAndKeepsThePreviewOpen()
+        Dim message As String = Nothing, stillOpen As Boolean
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                ' A sheet that is no envelope size: the drawing fails on it.
+                p.ctlPreview.Document.DefaultPageSettings.PaperSize = New PaperSize("A4", 827, 1169)
+                Ui.Click(p, 0)
+                stillOpen = p.Visible AndAlso p.DialogResult = DialogResult.None
+                p.Close()
+            End Sub).On(Of FormError)(
+            Sub(f)
+                message = f.lblMessage.Text
+                f.Close()
+            End Sub)
+        ShowPrintPreview(Nothing, Ui.Samples(1))
+        Assert.False(String.IsNullOrEmpty(message))
+        Assert.True(stillOpen)
+    End Sub
+
+    <Fact>
+    Public Sub PrintDialogAppliesTheSizeAgainAndPrints()
+        Dim before() As String = Ui.PdfFiles()
+        Dim paper As PaperSize = Nothing
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                p.ctlPreview.Document.DefaultPageSettings.PaperSize = EnvelopePaperSizes(EnvelopeSize.EnvelopeC4)
+                Ui.Click(p, 1)
+                paper = p.ctlPreview.Document.DefaultPageSettings.PaperSize
+                p.Close()
+            End Sub).On(Of Form)(
+            Sub(dialog) CType(dialog.AcceptButton, Button).PerformClick())
+        ShowPrintPreview(Nothing, TwoAddresses())
+        Assert.Equal("Envelope DL", paper.PaperName)
+        Dim text As String = Ui.NewPdfText(before)
+        Assert.Equal(2, Ui.PageCount(text))
+        Assert.Contains("Петров", text)
+    End Sub
+
+    <Fact>
+    Public Sub NoticeFormTogglePrintsAFrontAndABackPerEnvelope()
+        Dim before() As String = Ui.PdfFiles()
+        Dim states As New List(Of String)
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                Dim state As Action = Sub()
+                                          Dim paper As PaperSize = p.ctlPreview.Document.DefaultPageSettings.PaperSize
+                                          states.Add(paper.Width & "x" & paper.Height & " " & p.ctlPreview.Rows & " " & p.cmbPaperSize.Enabled)
+                                      End Sub
+                Ui.Click(p, 14)
+                state()
+                Ui.Click(p, 14)
+                state()
+                Ui.Click(p, 14)
+                Ui.Click(p, 0)
+            End Sub)
+        ShowPrintPreview(Nothing, TwoAddresses())
+        Assert.Equal({"409x583 2 False", "433x866 1 True"}, states)
+        Dim text As String = Ui.NewPdfText(before)
+        Assert.Equal(4, Ui.PageCount(text))
+    End Sub
+
+End Class
