@@ -12,26 +12,34 @@ Friend Class Ui
     Private ReadOnly steps As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents timer As New Timer With {.Interval = 100}
     Private ReadOnly started As Date = Now
+    Private Shared current As Ui
+
+    Friend Sub New()
+        If current IsNot Nothing Then current.timer.Stop()
+        current = Me
+        timer.Start()
+    End Sub
 
     Friend Function [On](Of T As Form)(action As Action(Of T)) As Ui
         steps.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(CType(f, T))))
-        timer.Start()
         Return Me
     End Function
 
     Private Sub timer_Tick(sender As Object, e As EventArgs) Handles timer.Tick
-        If steps.Count = 0 Then timer.Stop() : Return
         If (Now - started).TotalSeconds > 60 Then
             timer.Stop()
             For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
                 f.Close()
             Next
-            Return
+        ElseIf steps.Count > 0 Then
+            Dim form As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) steps.Peek().Key.IsInstanceOfType(f) AndAlso f.Visible)
+            If form Is Nothing Then Return
+            ' Painted first, as a person sees it. The step is posted, not run here: Mono does not
+            ' tick a timer again while its handler runs, and a step may open a modal dialog that
+            ' the next step answers.
+            form.Refresh()
+            form.BeginInvoke(steps.Dequeue().Value, form)
         End If
-        Dim form As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) steps.Peek().Key.IsInstanceOfType(f) AndAlso f.Visible)
-        ' Posted, not run here: Mono does not tick a timer again while its handler runs, and a
-        ' step may open a modal dialog that the next step answers.
-        If form IsNot Nothing Then form.BeginInvoke(steps.Dequeue().Value, form)
     End Sub
 
     Friend ReadOnly Property Done As Boolean
