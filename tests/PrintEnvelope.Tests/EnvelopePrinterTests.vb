@@ -36,13 +36,13 @@ Public Class EnvelopePrinterTests
     ''' <summary>Where the postcode stencil, the only black on an envelope without data, lands on the sheet, in mm.</summary>
     Private Function Stencil(size As EnvelopeSize, lineUp As AppSettings.LineUpMode) As PointF
         settings.LineUp = lineUp
-        Dim found As Rectangle = Ui.Find(Ui.Render(Ui.NewDocument(size, {New PrintEnvelopeData()}), True)(0), Color.Black)
+        Dim found As Rectangle = Ui.Find(Ui.Render(Ui.NewDocument(size, {New PrintEnvelopeData()}, "PlainPDF"), True)(0), Color.Black)
         Return New PointF(CSng(Math.Round(found.X * 25.4 / 25)), CSng(Math.Round(found.Y * 25.4 / 25)))
     End Function
 
     <Fact>
     Public Sub LinesUpTheEnvelopeOnTheSheetWhenThePrinterLacksItsSize()
-        ' DL is a size of the printer: the envelope is fed as it is, and the line-up is not used.
+        ' DL is a size of the plain printer: the envelope is fed as it is, and the line-up is not used.
         Assert.Equal(New PointF(10, 85), Stencil(EnvelopeSize.EnvelopeE65, AppSettings.LineUpMode.ModeUpRight))
         ' C5 is not: the envelope lies against the right edge of a landscape A4 sheet, at its top,
         ' middle or bottom.
@@ -56,7 +56,7 @@ Public Class EnvelopePrinterTests
 
     <Fact>
     Public Sub FindsOnlyAPaperOfTheSameWidthAndHeight()
-        Dim sizes As PrinterSettings.PaperSizeCollection = New PrinterSettings().PaperSizes
+        Dim sizes As PrinterSettings.PaperSizeCollection = New PrinterSettings() With {.PrinterName = "PlainPDF"}.PaperSizes
         Assert.Equal("Envelope DL", PrinterHelper.FindMatchingPaperSize(New PaperSize("DL", 433, 866), sizes).PaperName)
         Assert.Null(PrinterHelper.FindMatchingPaperSize(New PaperSize("DL", 866, 433), sizes))
         Assert.Null(PrinterHelper.FindMatchingPaperSize(New PaperSize("C5", 638, 902), sizes))

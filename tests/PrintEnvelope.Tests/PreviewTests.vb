@@ -62,7 +62,7 @@ Public Class PreviewTests
                        p.cmbPaperSize.SelectedIndex = 3
                        paper = p.ctlPreview.Document.DefaultPageSettings.PaperSize
                    End Sub)
-        Assert.Equal(New String() {"C6", "DL - Envelope DL", "C5", "C4", "B4"}, items)
+        Assert.Equal(New String() {"C6 - Envelope C6", "DL - Envelope DL", "C5 - Envelope C5", "C4 - Envelope C4", "B4 - Envelope B4"}, items)
         Assert.Equal(1, selected)
         Assert.Equal(New Size(902, 1276), New Size(paper.Width, paper.Height))
     End Sub

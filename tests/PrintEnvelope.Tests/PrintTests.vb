@@ -91,8 +91,13 @@ Public Class PrintTests
             End Sub)
         ShowPrintPreview(Nothing, TwoAddresses())
         Assert.Equal({"409x583 2 False", "433x866 1 True"}, states)
-        Dim text As String = Ui.NewPdfText(before)
-        Assert.Equal(4, Ui.PageCount(text))
+        ' The front names the sender, the back the recipient.
+        Dim pages() As String = Ui.NewPdfText(before).Split(ControlChars.FormFeed)
+        Assert.Equal(5, pages.Length)
+        Assert.Contains("Мое", pages(0))
+        Assert.Contains("Его", pages(1))
+        Assert.Contains("Иванов", pages(2))
+        Assert.Contains("Петров", pages(3))
     End Sub
 
 End Class

@@ -72,8 +72,9 @@ Friend Class Ui
         Return data
     End Function
 
-    Friend Shared Function NewDocument(size As EnvelopeSize, data() As PrintEnvelopeData) As PrintDocument
+    Friend Shared Function NewDocument(size As EnvelopeSize, data() As PrintEnvelopeData, Optional printerName As String = "PDF") As PrintDocument
         Dim doc As New PrintDocument()
+        doc.PrinterSettings.PrinterName = printerName
         ApplyEnvelopePaperSize(doc.DefaultPageSettings, size)
         Dim printer As New EnvelopePrinter(doc, data)
         Return doc
