@@ -364,8 +364,10 @@ Public Class FormPrintPreview
 
     Private Sub PrintDocumentAndClose()
         Try
-            ' Mono's PrintPreviewControl leaves its preview controller on the document; give it
-            ' back the default one so that the pages go to the printer.
+            ' The printing controller is on the document for this print alone. Mono's
+            ' PrintPreviewControl leaves its preview controller there, so the pages would not reach
+            ' the printer; and it draws the preview with any controller of this kind that it
+            ' finds there, so a redraw would print. Finally takes it off again.
             m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
             m_Document.Print()
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -374,6 +376,8 @@ Public Class FormPrintPreview
             ' Resetting DialogResult to None keeps a modally shown form open after a failed
             ' print.
             Me.DialogResult = Windows.Forms.DialogResult.None
+        Finally
+            m_Document.PrintController = Nothing
         End Try
     End Sub
 
@@ -389,9 +393,11 @@ Public Class FormPrintPreview
             Else
                 PrintEnvelope.ApplyEnvelopePaperSize(m_Document.DefaultPageSettings, AppSettings.GetInstance().SelectedEnvelopeSize)
             End If
-            ' As in PrintDocumentAndClose: the default controller instead of Mono's preview one.
+            ' As in PrintDocumentAndClose: the printing controller for this print alone, taken
+            ' off again so that the preview's redraws don't print.
             m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
             m_Document.Print()
+            m_Document.PrintController = Nothing
         End If
     End Sub
 

@@ -73,6 +73,28 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub ARedrawAfterAPrintDrawsThePreviewAndPrintsNothing()
+        Dim before() As String = Ui.PdfFiles(), printed() As String = Nothing
+        Dim pages As New List(Of Bitmap)
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                pages.Add(Ui.Snapshot(p.ctlPreview))
+                Ui.Click(p, 1)
+                Ui.NewPdfText(before)
+                printed = Ui.PdfFiles()
+                ' Frames off and on again: two redraws of the same page.
+                Ui.Click(p, 15)
+                Ui.Click(p, 15)
+                pages.Add(Ui.Snapshot(p.ctlPreview))
+                p.Close()
+            End Sub).On(Of Form)(
+            Sub(dialog) CType(dialog.AcceptButton, Button).PerformClick())
+        ShowPrintPreview(Nothing, Ui.Samples(1))
+        Assert.Null(Ui.NewPdfText(printed, 5))
+        Assert.True(Ui.Same(pages(0), pages(1)))
+    End Sub
+
+    <Fact>
     Public Sub NoticeFormTogglePrintsAFrontAndABackPerEnvelope()
         Dim before() As String = Ui.PdfFiles()
         Dim states As New List(Of String)

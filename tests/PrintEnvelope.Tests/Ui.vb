@@ -128,6 +128,13 @@ Friend Class Ui
         Return pngA.ToArray().SequenceEqual(pngB.ToArray())
     End Function
 
+    ''' <summary>The control as it paints itself.</summary>
+    Friend Shared Function Snapshot(control As Control) As Bitmap
+        Dim image As New Bitmap(control.Width, control.Height)
+        control.DrawToBitmap(image, New Rectangle(Point.Empty, control.Size))
+        Return image
+    End Function
+
     Friend Shared ReadOnly PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     Friend Shared Function PdfFiles() As String()
@@ -135,11 +142,12 @@ Friend Class Ui
     End Function
 
     ''' <summary>
-    ''' Waits for cups-pdf to write one PDF that is not in <paramref name="before"/>, and returns
-    ''' its text (pdftotext ends each page with a form feed), or Nothing.
+    ''' Waits up to <paramref name="seconds"/> for cups-pdf to write one PDF that is not in
+    ''' <paramref name="before"/>, and returns its text (pdftotext ends each page with a form
+    ''' feed), or Nothing.
     ''' </summary>
-    Friend Shared Function NewPdfText(before() As String) As String
-        For i As Integer = 1 To 150
+    Friend Shared Function NewPdfText(before() As String, Optional seconds As Integer = 30) As String
+        For i As Integer = 1 To seconds * 5
             Dim added() As String = PdfFiles().Except(before).ToArray()
             If added.Length > 0 Then
                 Threading.Thread.Sleep(1000)
