@@ -2,6 +2,10 @@ Imports PrintEnvelope.PrintEnvelope
 
 Public Class DialogTests
 
+    Public Sub New()
+        AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.EnvelopeE65
+    End Sub
+
     <Fact>
     Public Sub DataDialogEditsTheCurrentEnvelope()
         Dim data() As PrintEnvelopeData = Ui.Samples(3)

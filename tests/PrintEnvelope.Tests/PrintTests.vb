@@ -42,6 +42,8 @@ Public Class PrintTests
                 p.ctlPreview.Document.DefaultPageSettings.PaperSize = New PaperSize("A4", 827, 1169)
                 Ui.Click(p, 0)
                 stillOpen = p.Visible AndAlso p.DialogResult = DialogResult.None
+                ' The print on A4 wrote EnvelopeNone to the settings, which the close saves.
+                AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.EnvelopeE65
                 p.Close()
             End Sub).On(Of FormError)(
             Sub(f)

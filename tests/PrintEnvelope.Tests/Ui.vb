@@ -34,10 +34,14 @@ Friend Class Ui
         ElseIf steps.Count > 0 Then
             Dim form As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) steps.Peek().Key.IsInstanceOfType(f) AndAlso f.Visible)
             If form Is Nothing Then Return
-            ' Painted first, as a person sees it. The step is posted, not run here: Mono does not
-            ' tick a timer again while its handler runs, and a step may open a modal dialog that
-            ' the next step answers.
+            ' Painted first, as a person sees it, with its controls: Mono's Refresh of a form
+            ' paints none of them. The step is posted, not run here: Mono does not tick a timer
+            ' again while its handler runs, and a step may open a modal dialog that the next step
+            ' answers.
             form.Refresh()
+            For Each child As Control In form.Controls
+                child.Refresh()
+            Next
             form.BeginInvoke(steps.Dequeue().Value, form)
         End If
     End Sub
