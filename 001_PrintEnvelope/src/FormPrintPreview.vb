@@ -394,11 +394,17 @@ Public Class FormPrintPreview
                 PrintEnvelope.ApplyEnvelopePaperSize(m_Document.DefaultPageSettings, AppSettings.GetInstance().SelectedEnvelopeSize)
             End If
             ' As in PrintDocumentAndClose: the printing controller for this print alone, taken
-            ' off again so that the preview's redraws don't print.
-            m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
-            m_Document.Print()
-            m_Document.PrintController = Nothing
+            ' off again so that the preview's redraws don't print, and a failed print shown.
+            Try
+                m_Document.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
+                m_Document.Print()
+            Catch ex As Exception
+                MessageDialogs.ShowErrorDialog(ex)
+            Finally
+                m_Document.PrintController = Nothing
+            End Try
         End If
+        dlgPrint.Dispose()
     End Sub
 
     Private Sub EditEnvelopeData()

@@ -35,24 +35,27 @@ Public Class PrintTests
 
     <Fact>
     Public Sub FailedPrintShowsTheErrorAndKeepsThePreviewOpen()
-        Dim message As String = Nothing, stillOpen As Boolean
+        Dim data() As PrintEnvelopeData = Ui.Samples(1)
+        Dim messages As New List(Of String), stillOpen As New List(Of Boolean)
+        Dim closeError As Action(Of FormError) = Sub(f)
+                                                     messages.Add(f.lblMessage.Text)
+                                                     f.Close()
+                                                 End Sub
         Dim script As Ui = New Ui().On(Of FormPrintPreview)(
             Sub(p)
-                ' A sheet that is no envelope size: the drawing fails on it.
-                p.ctlPreview.Document.DefaultPageSettings.PaperSize = New PaperSize("A4", 827, 1169)
+                ' The preview has drawn the envelope; its print fails on an address that is Nothing.
+                data(0).ToAddr = Nothing
+                Ui.Click(p, 1)
+                stillOpen.Add(p.Visible)
                 Ui.Click(p, 0)
-                stillOpen = p.Visible AndAlso p.DialogResult = DialogResult.None
-                ' The print on A4 wrote EnvelopeNone to the settings, which the close saves.
-                AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.EnvelopeE65
+                stillOpen.Add(p.Visible AndAlso p.DialogResult = DialogResult.None)
                 p.Close()
-            End Sub).On(Of FormError)(
-            Sub(f)
-                message = f.lblMessage.Text
-                f.Close()
-            End Sub)
-        ShowPrintPreview(Nothing, Ui.Samples(1))
-        Assert.False(String.IsNullOrEmpty(message))
-        Assert.True(stillOpen)
+            End Sub).On(Of Form)(
+            Sub(dialog) CType(dialog.AcceptButton, Button).PerformClick()).On(closeError).On(closeError)
+        ShowPrintPreview(Nothing, data)
+        Assert.Equal(2, messages.Count)
+        Assert.DoesNotContain(messages, AddressOf String.IsNullOrEmpty)
+        Assert.Equal({True, True}, stillOpen)
     End Sub
 
     <Fact>
