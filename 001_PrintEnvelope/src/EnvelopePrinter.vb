@@ -186,9 +186,9 @@ Friend Class EnvelopePrinter
         ' Get format envelope
         Dim pageSize As PaperSize = e.PageSettings.PaperSize
 
-        ' Stays EnvelopeNone when the page size matches neither the notice form nor any envelope
-        ' size.
-        Dim detectedSize As PrintEnvelope.EnvelopeSize = PrintEnvelope.EnvelopeSize.EnvelopeNone
+        ' Stays the size in the settings when the page size matches neither the notice form nor
+        ' any envelope size: a plain sheet, on which AlignPage places that envelope.
+        Dim detectedSize As PrintEnvelope.EnvelopeSize = AppSettings.GetInstance().SelectedEnvelopeSize
 
         Dim i, j As Integer
 

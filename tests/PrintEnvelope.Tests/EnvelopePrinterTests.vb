@@ -31,6 +31,11 @@ Public Class EnvelopePrinterTests
         Assert.Equal(EnvelopeSize.EnvelopeC4, settings.SelectedEnvelopeSize)
         Ui.Render(Ui.NewDocument(EnvelopeSize.Form119, Ui.Samples(1)))
         Assert.Equal(EnvelopeSize.EnvelopeC4, settings.SelectedEnvelopeSize)
+        ' A sheet of no envelope size takes the envelope in the settings.
+        Dim onA4 As PrintDocument = Ui.NewDocument(EnvelopeSize.EnvelopeC4, Ui.Samples(1))
+        onA4.DefaultPageSettings.PaperSize = New PaperSize("A4", 827, 1169)
+        Assert.Single(Ui.Render(onA4))
+        Assert.Equal(EnvelopeSize.EnvelopeC4, settings.SelectedEnvelopeSize)
     End Sub
 
     ''' <summary>Where the postcode stencil, the only black on an envelope without data, lands on the sheet, in mm.</summary>
