@@ -760,9 +760,9 @@ Friend Class EnvelopePrinter
     ' draw index digits
     Private Sub DrawIndexDigits(ByVal gr As Graphics, ByVal left As Single, ByVal top As Single, ByVal str As String)
 
-        ' Only the first six characters are drawn. Each character's code value selects a
-        ' digitStrokes row, so row n must hold the strokes for digit n.
-        If Not (IsNumeric(str)) Then Exit Sub
+        ' Only the first six characters are drawn, and only when all are digits. Each character's
+        ' code value selects a digitStrokes row, so row n must hold the strokes for digit n.
+        If str Like "*[!0-9]*" Then Exit Sub
 
         Dim digit As Integer
         Dim length As Integer

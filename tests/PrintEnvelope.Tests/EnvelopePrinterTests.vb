@@ -38,6 +38,13 @@ Public Class EnvelopePrinterTests
         Assert.Equal(EnvelopeSize.EnvelopeC4, settings.SelectedEnvelopeSize)
     End Sub
 
+    <Fact>
+    Public Sub DrawsNoBigDigitsForACodeOfOtherCharacters()
+        Dim data() As PrintEnvelopeData = Ui.Samples(1)
+        data(0).ToIndex = " 10100"
+        Assert.Single(Ui.Render(Ui.NewDocument(EnvelopeSize.EnvelopeE65, data)))
+    End Sub
+
     ''' <summary>Where the postcode stencil, the only black on an envelope without data, lands on the sheet, in mm.</summary>
     Private Function Stencil(size As EnvelopeSize, lineUp As AppSettings.LineUpMode) As PointF
         settings.LineUp = lineUp
