@@ -279,8 +279,8 @@ Public Class FormPrintPreview
                     ctlPreview.Rows = 2
                 Else
                     ' Leaving notification mode restores the envelope size chosen in the
-                    ' combo.
-                    Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(cmbPaperSize.SelectedIndex)
+                    ' combo, or the size in the settings when the combo has none selected.
+                    Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(CInt(IIf(cmbPaperSize.SelectedIndex < 0, AppSettings.GetInstance().SelectedEnvelopeSize, cmbPaperSize.SelectedIndex)))
                     Dim SizePrinter As PaperSize = PrinterHelper.FindMatchingPaperSize(Size1, m_Document.PrinterSettings.PaperSizes)
                     If SizePrinter Is Nothing Then SizePrinter = Size1
                     m_Document.DefaultPageSettings.PaperSize = SizePrinter

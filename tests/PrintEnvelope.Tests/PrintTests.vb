@@ -127,4 +127,22 @@ Public Class PrintTests
         Assert.Contains("Петров", pages(3))
     End Sub
 
+    <Fact>
+    Public Sub NoticeFormOffGoesBackToTheSizeInTheSettingsWhenTheComboHasNone()
+        AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.Form119
+        Dim paper As PaperSize = Nothing, rows As Integer
+        Dim script As Ui = New Ui().On(Of FormPrintPreview)(
+            Sub(p)
+                Ui.Click(p, 14)
+                Ui.Click(p, 14)
+                paper = p.ctlPreview.Document.DefaultPageSettings.PaperSize
+                rows = p.ctlPreview.Rows
+                AppSettings.GetInstance().SelectedEnvelopeSize = EnvelopeSize.EnvelopeE65
+                p.Close()
+            End Sub)
+        ShowPrintPreview(Nothing, Ui.Samples(1))
+        Assert.Equal(New Size(409, 583), New Size(paper.Width, paper.Height))
+        Assert.Equal(1, rows)
+    End Sub
+
 End Class
