@@ -524,7 +524,7 @@ Friend Class EnvelopePrinter
             ' Values may run past the ruled line up to the stamp's right edge: toLineWidth is the
             ' larger of the two. For the first size that is max(70, 147 − 5 − 66) = 76 mm.
             fitLength = GetFittingLength(gr, addressBoldFont, toLineWidth - widthTo, str)
-            gr.DrawString(Left(str, fitLength), addressBoldFont, Brushes.Black, baseX + toLeft + widthWhere, baseY - 32.5F, stringFormat_To)
+            gr.DrawString(Left(str, fitLength), addressBoldFont, Brushes.Black, baseX + toLeft + widthTo, baseY - 32.5F, stringFormat_To)
             str = str.Substring(fitLength).Trim()
 
             fitLength = GetFittingLength(gr, addressBoldFont, toLineWidth, str)
@@ -868,7 +868,7 @@ Friend Class EnvelopePrinter
             Next x
 
             ' size of substring
-            Dim textSize As SizeF = gr.MeasureString(Left(str, pos), font)
+            Dim textSize As SizeF = gr.MeasureString(Left(str, pos + 1), font)
 
             ' A first segment wider than maxWidth is returned whole, so a long word overflows
             ' instead of being split.
