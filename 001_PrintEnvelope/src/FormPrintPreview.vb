@@ -120,6 +120,8 @@ Public Class FormPrintPreview
 
     Private Sub FormPrintPreview_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If m_okNoPrinter Then
+            ' Cleared first, so that the paints while the warning is open show no other.
+            m_okNoPrinter = False
             MessageDialogs.ShowWarning(Me, "Принтер не установлен." & vbCrLf _
                 & "Для того чтобы печатать, необходимо установить принтер.")
             Me.Close()
