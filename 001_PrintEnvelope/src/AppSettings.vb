@@ -57,22 +57,26 @@ Friend Class AppSettings
             regKey = Registry.CurrentUser.CreateSubKey(_registryPath)
         End If
 
-        regKey.SetValue("WindowWidth", WindowWidth)
-        regKey.SetValue("WindowHeight", WindowHeight)
-        regKey.SetValue("WindowLeft", WindowLeft)
-        regKey.SetValue("WindowTop", WindowTop)
-        regKey.SetValue("WindowMaximized", WindowMaximized)
-        regKey.SetValue("DrawFrames", DrawFrames)
-        regKey.SetValue("DrawBigDigits", DrawBigDigits)
-        ' Enums are stored as integers, and Load casts them back.
-        regKey.SetValue("EnvelopeSize", CInt(SelectedEnvelopeSize))
-        regKey.SetValue("ToName", ToName)
-        regKey.SetValue("ToAddr", ToAddr)
-        regKey.SetValue("ToIndex", ToIndex)
-        regKey.SetValue("FromName", FromName)
-        regKey.SetValue("FromAddr", FromAddr)
-        regKey.SetValue("FromIndex", FromIndex)
-        regKey.SetValue("LineUpMode", CInt(LineUp))
+        Try
+            regKey.SetValue("WindowWidth", WindowWidth)
+            regKey.SetValue("WindowHeight", WindowHeight)
+            regKey.SetValue("WindowLeft", WindowLeft)
+            regKey.SetValue("WindowTop", WindowTop)
+            regKey.SetValue("WindowMaximized", WindowMaximized)
+            regKey.SetValue("DrawFrames", DrawFrames)
+            regKey.SetValue("DrawBigDigits", DrawBigDigits)
+            ' Enums are stored as integers, and Load casts them back.
+            regKey.SetValue("EnvelopeSize", CInt(SelectedEnvelopeSize))
+            regKey.SetValue("ToName", ToName)
+            regKey.SetValue("ToAddr", ToAddr)
+            regKey.SetValue("ToIndex", ToIndex)
+            regKey.SetValue("FromName", FromName)
+            regKey.SetValue("FromAddr", FromAddr)
+            regKey.SetValue("FromIndex", FromIndex)
+            regKey.SetValue("LineUpMode", CInt(LineUp))
+        Finally
+            regKey.Close()
+        End Try
     End Sub
 
     Friend Sub Load()

@@ -586,8 +586,8 @@ Friend Class EnvelopePrinter
 
                 gr.DrawString("Простое   Заказное   Ускоренное", labelFont, lineBrush, baseX + toLeft + 10, baseY - fromTop - 5.5F, stringFormat_Lower)
 
-                noticeInfoSmallFont = Nothing
-                noticeInfo = Nothing
+                noticeInfoSmallFont.Dispose()
+                noticeInfo.Dispose()
 
                 DrawCheckBox(gr, baseX, baseY - fromTop + 2, "Письмо")
                 DrawCheckBox(gr, baseX, baseY - fromTop + 6.5F, "Бандероль")
@@ -731,6 +731,9 @@ Friend Class EnvelopePrinter
             Next
 
         End If
+
+        ' The fonts are made for this page alone.
+        addressFont.Dispose() : addressBoldFont.Dispose() : indexFont.Dispose() : labelFont.Dispose() : smallLabelFont.Dispose()
     End Sub
 
     ' clean up
@@ -746,13 +749,14 @@ Friend Class EnvelopePrinter
             labelFont = Nothing
 
             ' release pens
-            stampPen = Nothing
-            thinPen = Nothing
-            digitPen = Nothing
-            cutPen = Nothing
+            stampPen.Dispose()
+            thinPen.Dispose()
+            framePen.Dispose()
+            digitPen.Dispose()
+            cutPen.Dispose()
 
             ' release brush
-            lineBrush = Nothing
+            lineBrush.Dispose()
         Catch ex As System.Exception
         End Try
     End Sub

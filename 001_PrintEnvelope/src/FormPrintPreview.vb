@@ -419,6 +419,7 @@ Public Class FormPrintPreview
         If frmData.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             ctlPreview.InvalidatePreview()
         End If
+        frmData.Dispose()
     End Sub
 
     Private Sub mnuEnvLineUpLeft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEnvLineUpLeft.Click

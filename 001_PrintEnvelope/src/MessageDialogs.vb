@@ -38,5 +38,6 @@ Module MessageDialogs
     Public Sub ShowErrorDialog(ByVal ex As Exception)
         Dim frm As New FormError(ex)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 End Module

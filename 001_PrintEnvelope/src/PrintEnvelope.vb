@@ -60,12 +60,15 @@ Public Module PrintEnvelope
         ppf.Document = doc
         ppf.DataArr = data
 
-        Dim res As DialogResult = ppf.ShowDialog(c)
+        Try
+            Dim res As DialogResult = ppf.ShowDialog(c)
+        Finally
+            ppf.Dispose()
+            ppc = Nothing
 
-        ppc = Nothing
-
-        doc.Dispose()
-        doc = Nothing
+            doc.Dispose()
+            doc = Nothing
+        End Try
 
         ' This runs whatever the dialog result is, so a cancelled preview still saves.
         AppSettings.GetInstance().Save()
