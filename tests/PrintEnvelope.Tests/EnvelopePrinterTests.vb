@@ -68,7 +68,7 @@ Public Class EnvelopePrinterTests
 
     <Fact>
     Public Sub FindsOnlyAPaperOfTheSameWidthAndHeight()
-        Dim sizes As PrinterSettings.PaperSizeCollection = New PrinterSettings() With {.PrinterName = "PlainPDF"}.PaperSizes
+        Dim sizes As PrinterSettings.PaperSizeCollection = Ui.NewDocument(EnvelopeSize.EnvelopeE65, Ui.Samples(1), "PlainPDF").PrinterSettings.PaperSizes
         Assert.Equal("Envelope DL", PrinterHelper.FindMatchingPaperSize(New PaperSize("DL", 433, 866), sizes).PaperName)
         Assert.Null(PrinterHelper.FindMatchingPaperSize(New PaperSize("DL", 866, 433), sizes))
         Assert.Null(PrinterHelper.FindMatchingPaperSize(New PaperSize("C5", 638, 902), sizes))

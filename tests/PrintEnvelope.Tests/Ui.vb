@@ -77,8 +77,16 @@ Friend Class Ui
     End Function
 
     Friend Shared Function NewDocument(size As EnvelopeSize, data() As PrintEnvelopeData, Optional printerName As String = "PDF") As PrintDocument
+        ' Mono keeps the first PrinterSettings made as the default printer's, shares its paper list
+        ' with each later one, and refills that list in place when one is first set to another
+        ' printer. So the document's is not the first, and takes another printer with a list of
+        ' its own.
+        Dim first As New PrinterSettings()
         Dim doc As New PrintDocument()
-        doc.PrinterSettings.PrinterName = printerName
+        If printerName <> first.PrinterName Then
+            GetType(PrinterSettings).GetField("paper_sizes", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(doc.PrinterSettings, Nothing)
+            doc.PrinterSettings.PrinterName = printerName
+        End If
         ApplyEnvelopePaperSize(doc.DefaultPageSettings, size)
         Dim printer As New EnvelopePrinter(doc, data)
         Return doc
