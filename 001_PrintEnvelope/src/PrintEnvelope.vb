@@ -6,10 +6,7 @@ Public Module PrintEnvelope
     ''' enum value.
     ''' </summary>
     Public EnvelopePaperSizes As PaperSize() = New PaperSize() {New PaperSize("C6", 449, 638), New PaperSize("DL", 433, 866), New PaperSize("C5", 638, 902), New PaperSize("C4", 902, 1276), New PaperSize("B4", 984, 1390), New PaperSize("ф.119", 409, 583)}
-    ''' <summary>
-    ''' Index 5 must stay in step with EnvelopeSize.Form119 = 5.
-    ''' </summary>
-    Public F119PaperSize As PaperSize = EnvelopePaperSizes(5)
+    Public F119PaperSize As PaperSize = EnvelopePaperSizes(EnvelopeSize.Form119)
 
     Public Sub ShowPrintPreview(Optional c As IWin32Window = Nothing)
         Dim data As New PrintEnvelopeData()
@@ -61,7 +58,7 @@ Public Module PrintEnvelope
         ppf.DataArr = data
 
         Try
-            Dim res As DialogResult = ppf.ShowDialog(c)
+            ppf.ShowDialog(c)
         Finally
             ppf.Dispose()
             ppc = Nothing
@@ -76,18 +73,18 @@ Public Module PrintEnvelope
 
     Friend Sub ApplyEnvelopePaperSize(ps As PageSettings, size As EnvelopeSize)
         ps.Landscape = True
-        Dim paper1 As PaperSize
+        Dim envelopePaper As PaperSize
         If size = EnvelopeSize.Form119 Then
-            paper1 = F119PaperSize
+            envelopePaper = F119PaperSize
         Else
             ' EnvelopeNone (-1) would throw IndexOutOfRangeException here.
-            paper1 = EnvelopePaperSizes(CInt(size))
+            envelopePaper = EnvelopePaperSizes(size)
         End If
-        Dim paper2 As PaperSize = PrinterHelper.FindMatchingPaperSize(paper1, ps.PrinterSettings.PaperSizes)
+        Dim printerPaper As PaperSize = PrinterHelper.FindMatchingPaperSize(envelopePaper, ps.PrinterSettings.PaperSizes)
 
         ' Prefer the printer's own matching size. When there is none (Nothing), fall back to
         ' the custom size.
-        ps.PaperSize = If(paper2, paper1)
+        ps.PaperSize = If(printerPaper, envelopePaper)
     End Sub
 
     Public Class PrintEnvelopeData
