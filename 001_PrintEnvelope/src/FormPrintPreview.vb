@@ -157,56 +157,56 @@ Public Class FormPrintPreview
         '# В ComboBox "Paper" занести размер конвертов
         Dim i As PrintEnvelope.EnvelopeSize = PrintEnvelope.EnvelopeSize.EnvelopeC6
         Do
-            Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(i)
-            Dim SizePrinter As PaperSize = Nothing
+            Dim envelopePaper As PaperSize = PrintEnvelope.EnvelopePaperSizes(i)
+            Dim printerPaper As PaperSize = Nothing
             If Not IsNothing(m_Document) Then
-                SizePrinter = PrinterHelper.FindMatchingPaperSize(Size1, m_Document.PrinterSettings.PaperSizes)
+                printerPaper = PrinterHelper.FindMatchingPaperSize(envelopePaper, m_Document.PrinterSettings.PaperSizes)
             End If
-            If Not IsNothing(SizePrinter) Then
-                cmbPaperSize.Items.Add(Size1.PaperName & " - " & SizePrinter.PaperName)
+            If Not IsNothing(printerPaper) Then
+                cmbPaperSize.Items.Add(envelopePaper.PaperName & " - " & printerPaper.PaperName)
             Else
-                cmbPaperSize.Items.Add(Size1.PaperName)
+                cmbPaperSize.Items.Add(envelopePaper.PaperName)
             End If
 
             '# Выделить текущий размер документа
             If Not IsNothing(m_Document) Then
-                SizePrinter = m_Document.DefaultPageSettings.PaperSize()
+                printerPaper = m_Document.DefaultPageSettings.PaperSize()
                 ' Matches by width and height rather than by name. If no size matches, nothing
-                ' is selected. Selecting an entry raises ctlPaperSize_IndexChanged, which
+                ' is selected. Selecting an entry raises cmbPaperSize_SelectedIndexChanged, which
                 ' writes the printer's matching size back to the document.
-                If (SizePrinter.Width = Size1.Width) AndAlso (SizePrinter.Height = Size1.Height) Then
+                If (printerPaper.Width = envelopePaper.Width) AndAlso (printerPaper.Height = envelopePaper.Height) Then
                     cmbPaperSize.SelectedIndex = cmbPaperSize.Items.Count - 1
                 End If
             End If
 
             i = CType(i + 1, PrintEnvelope.EnvelopeSize)
-        Loop While i <= 4
+        Loop While i <= PrintEnvelope.EnvelopeSize.EnvelopeB4
     End Sub
 
-    Private Sub ctlPaperSize_IndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbPaperSize.SelectedIndexChanged
+    Private Sub cmbPaperSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbPaperSize.SelectedIndexChanged
         If IsNothing(m_Document) Then Return
 
         '# Установить размер конверта
-        Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(cmbPaperSize.SelectedIndex)
-        Dim SizePrinter As PaperSize = PrinterHelper.FindMatchingPaperSize(Size1, m_Document.PrinterSettings.PaperSizes)
+        Dim envelopePaper As PaperSize = PrintEnvelope.EnvelopePaperSizes(cmbPaperSize.SelectedIndex)
+        Dim printerPaper As PaperSize = PrinterHelper.FindMatchingPaperSize(envelopePaper, m_Document.PrinterSettings.PaperSizes)
         ' The printer has no matching size, so the envelope's own dimensions are used.
-        If SizePrinter Is Nothing Then SizePrinter = Size1
-        m_Document.DefaultPageSettings.PaperSize = SizePrinter
+        If printerPaper Is Nothing Then printerPaper = envelopePaper
+        m_Document.DefaultPageSettings.PaperSize = printerPaper
         ctlPreview.InvalidatePreview()
     End Sub
 
-    Private Sub ctlPaperSizeMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim sender1 As MenuItem = CType(sender, MenuItem)
+    Private Sub mnuPaperSize_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim item As MenuItem = CType(sender, MenuItem)
         If IsNothing(m_Document) Then Return
 
         '# Установить размер конверта
-        Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(sender1.Index)
-        Dim SizePrinter As PaperSize = PrinterHelper.FindMatchingPaperSize(Size1, m_Document.PrinterSettings.PaperSizes)
-        If SizePrinter Is Nothing Then SizePrinter = Size1
-        m_Document.DefaultPageSettings.PaperSize = SizePrinter
+        Dim envelopePaper As PaperSize = PrintEnvelope.EnvelopePaperSizes(item.Index)
+        Dim printerPaper As PaperSize = PrinterHelper.FindMatchingPaperSize(envelopePaper, m_Document.PrinterSettings.PaperSizes)
+        If printerPaper Is Nothing Then printerPaper = envelopePaper
+        m_Document.DefaultPageSettings.PaperSize = printerPaper
         ctlPreview.InvalidatePreview()
 
-        ctlToolbar.Buttons.Item(ToolbarButtonIndex.EnvelopeSize).Text = sender1.Text
+        ctlToolbar.Buttons.Item(ToolbarButtonIndex.EnvelopeSize).Text = item.Text
     End Sub
 
     Private Sub ShowCurrentEnvelope()
@@ -254,23 +254,23 @@ Public Class FormPrintPreview
                 ' result is clamped at 0.1, the same lower bound as the 10% that
                 ' cmbZoom_TextChanged accepts.
                 Dim dblZoom As Double = ctlPreview.Zoom / Math.Sqrt(2)
-                ctlPreview.Zoom = CDbl(IIf(dblZoom >= 0.1, dblZoom, 0.1))
+                ctlPreview.Zoom = If(dblZoom >= 0.1, dblZoom, 0.1)
 
             Case ToolbarButtonIndex.ZoomIn
                 ' Two steps double the zoom, for example 1.0, then 1.414, then 2.0, clamped at
                 ' 5 (500%).
                 Dim dblZoom As Double = ctlPreview.Zoom * Math.Sqrt(2)
-                ctlPreview.Zoom = CDbl(IIf(dblZoom <= 5, dblZoom, 5.0))
+                ctlPreview.Zoom = If(dblZoom <= 5, dblZoom, 5.0)
 
             Case ToolbarButtonIndex.PrevPage
                 m_CurrentEnv -= 1
-                ctlPreview.StartPage = m_CurrentEnv * CInt(IIf(m_okEnvelopeOrF119, 2, 1))
+                ctlPreview.StartPage = m_CurrentEnv * If(m_okEnvelopeOrF119, 2, 1)
 
             Case ToolbarButtonIndex.NextPage
                 m_CurrentEnv += 1
                 ' In notification mode each envelope takes two preview pages, shown as two
                 ' rows. Envelope index 2 therefore starts at page 4, and at page 2 otherwise.
-                ctlPreview.StartPage = m_CurrentEnv * CInt(IIf(m_okEnvelopeOrF119, 2, 1))
+                ctlPreview.StartPage = m_CurrentEnv * If(m_okEnvelopeOrF119, 2, 1)
 
             Case ToolbarButtonIndex.EnvelopeOrF119
                 m_okEnvelopeOrF119 = Not m_okEnvelopeOrF119
@@ -282,10 +282,10 @@ Public Class FormPrintPreview
                 Else
                     ' Leaving notification mode restores the envelope size chosen in the
                     ' combo, or the size in the settings when the combo has none selected.
-                    Dim Size1 As PaperSize = PrintEnvelope.EnvelopePaperSizes(CInt(IIf(cmbPaperSize.SelectedIndex < 0, AppSettings.GetInstance().SelectedEnvelopeSize, cmbPaperSize.SelectedIndex)))
-                    Dim SizePrinter As PaperSize = PrinterHelper.FindMatchingPaperSize(Size1, m_Document.PrinterSettings.PaperSizes)
-                    If SizePrinter Is Nothing Then SizePrinter = Size1
-                    m_Document.DefaultPageSettings.PaperSize = SizePrinter
+                    Dim envelopePaper As PaperSize = PrintEnvelope.EnvelopePaperSizes(If(cmbPaperSize.SelectedIndex < 0, AppSettings.GetInstance().SelectedEnvelopeSize, cmbPaperSize.SelectedIndex))
+                    Dim printerPaper As PaperSize = PrinterHelper.FindMatchingPaperSize(envelopePaper, m_Document.PrinterSettings.PaperSizes)
+                    If printerPaper Is Nothing Then printerPaper = envelopePaper
+                    m_Document.DefaultPageSettings.PaperSize = printerPaper
                     ctlPreview.Rows = 1
                     ctlPreview.StartPage = m_CurrentEnv
                 End If
@@ -310,7 +310,7 @@ Public Class FormPrintPreview
             Case ToolbarButtonIndex.EnvelopeLineUp
                 '# Выравнивание адресов на конверте
                 AppSettings.GetInstance().LineUp = CType(CInt(AppSettings.GetInstance().LineUp) + 1, AppSettings.LineUpMode)
-                If CInt(AppSettings.GetInstance().LineUp) > 2 _
+                If AppSettings.GetInstance().LineUp > AppSettings.LineUpMode.ModeUpRight _
                     Then AppSettings.GetInstance().LineUp = AppSettings.LineUpMode.ModeUpLeft
 
             Case ToolbarButtonIndex.Close
@@ -341,10 +341,10 @@ Public Class FormPrintPreview
         '# Поддержка клавиш "+" и "-" для увеличения/уменьшения изображения
         If e.KeyValue = Keys.Add Then
             dblZoom = ctlPreview.Zoom * (Math.Sqrt(2))
-            ctlPreview.Zoom = CDbl(IIf(dblZoom <= 5, dblZoom, 5.0))
+            ctlPreview.Zoom = If(dblZoom <= 5, dblZoom, 5.0)
         ElseIf e.KeyValue = Keys.Subtract Then
             dblZoom = ctlPreview.Zoom / (Math.Sqrt(2))
-            ctlPreview.Zoom = CDbl(IIf(dblZoom >= 0.1, dblZoom, 0.1))
+            ctlPreview.Zoom = If(dblZoom >= 0.1, dblZoom, 0.1)
         End If
         cmbZoom.Text = CStr(CInt(ctlPreview.Zoom * 100)) & "%"
 
@@ -352,12 +352,12 @@ Public Class FormPrintPreview
         If ctlPreview.ContainsFocus Then
             If e.KeyValue = Keys.PageDown AndAlso m_CurrentEnv < m_EnvCount - 1 Then
                 m_CurrentEnv += 1
-                ctlPreview.StartPage = m_CurrentEnv * CInt(IIf(m_okEnvelopeOrF119, 2, 1))
+                ctlPreview.StartPage = m_CurrentEnv * If(m_okEnvelopeOrF119, 2, 1)
             End If
 
             If e.KeyValue = Keys.PageUp AndAlso m_CurrentEnv > 0 Then
                 m_CurrentEnv -= 1
-                ctlPreview.StartPage = m_CurrentEnv * CInt(IIf(m_okEnvelopeOrF119, 2, 1))
+                ctlPreview.StartPage = m_CurrentEnv * If(m_okEnvelopeOrF119, 2, 1)
             End If
 
             ShowCurrentEnvelope()
@@ -412,7 +412,7 @@ Public Class FormPrintPreview
     Private Sub EditEnvelopeData()
         Dim frmData As New FormEnvelopeData
         '# PrintPreviewControl не поддерживает свойство StartRow - вычислить номер конверта самим
-        Dim EnvNo As Integer = CInt(ctlPreview.StartPage / CInt(IIf(m_okEnvelopeOrF119, 2, 1)))
+        Dim EnvNo As Integer = CInt(ctlPreview.StartPage / If(m_okEnvelopeOrF119, 2, 1))
         frmData.Data = m_DataArr(EnvNo)
 
         ' The preview is redrawn only after OK.
