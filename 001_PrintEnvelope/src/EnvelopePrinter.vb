@@ -211,8 +211,6 @@ Friend Class EnvelopePrinter
             isForm119 = False
         End If
 
-        Dim envelopeFormat As PrintEnvelope.EnvelopeSize
-
         Dim envelopeHeight, stampTop, fromTop, toIndexHeight, fromIndexHeight As Single
 
         Dim labelFontSize, smallFontSize As Single
@@ -267,22 +265,21 @@ Friend Class EnvelopePrinter
         stringFormat_Lower.Alignment = StringAlignment.Center
 
         ' Parameter init...
-        envelopeFormat = detectedSize
         ' Every table below is indexed by the detected size, so row order in the tables must
         ' follow the EnvelopeSize values.
-        labelFontSize = fontSizes(envelopeFormat, 0) : smallFontSize = fontSizes(envelopeFormat, 1)
+        labelFontSize = fontSizes(detectedSize, 0) : smallFontSize = fontSizes(detectedSize, 1)
 
-        envelopeHeight = envelopeHeights(envelopeFormat, 0)
+        envelopeHeight = envelopeHeights(detectedSize, 0)
 
-        envelopeLength = envelopeWidths(envelopeFormat, 0) : stampRight = envelopeWidths(envelopeFormat, 1) : fromLeft = envelopeWidths(envelopeFormat, 2)
-        toLeft = envelopeWidths(envelopeFormat, 3) : toLineLength = envelopeWidths(envelopeFormat, 4)
-        fromWidth = envelopeWidths(envelopeFormat, 5) : extraOffset = envelopeWidths(envelopeFormat, 6) : toIndexWidth = envelopeWidths(envelopeFormat, 7) : fromIndexWidth = envelopeWidths(envelopeFormat, 8)
+        envelopeLength = envelopeWidths(detectedSize, 0) : stampRight = envelopeWidths(detectedSize, 1) : fromLeft = envelopeWidths(detectedSize, 2)
+        toLeft = envelopeWidths(detectedSize, 3) : toLineLength = envelopeWidths(detectedSize, 4)
+        fromWidth = envelopeWidths(detectedSize, 5) : extraOffset = envelopeWidths(detectedSize, 6) : toIndexWidth = envelopeWidths(detectedSize, 7) : fromIndexWidth = envelopeWidths(detectedSize, 8)
 
         ' Height columns read here: 1 stamp corner above base, 2 top of the sender block above
         ' base, 4 and 5 heights of the destination and sender code boxes.
-        stampTop = envelopeHeights(envelopeFormat, 1) : fromTop = envelopeHeights(envelopeFormat, 2) : toIndexHeight = envelopeHeights(envelopeFormat, 4) : fromIndexHeight = envelopeHeights(envelopeFormat, 5)
+        stampTop = envelopeHeights(detectedSize, 1) : fromTop = envelopeHeights(detectedSize, 2) : toIndexHeight = envelopeHeights(detectedSize, 4) : fromIndexHeight = envelopeHeights(detectedSize, 5)
         ' Number of sender lines, 3 or 2 in the tables.
-        fromLineCount = CInt(envelopeHeights(envelopeFormat, 6))
+        fromLineCount = CInt(envelopeHeights(detectedSize, 6))
 
         ' default
         baseY = envelopeHeight - 25
@@ -303,19 +300,19 @@ Friend Class EnvelopePrinter
 
         ' Runs after pageOffset is set, because AlignPage adds pageOffset to its translation.
         If hasHardMargins Then
-            AlignPage(envelopeFormat, e)
+            AlignPage(detectedSize, e)
         End If
 
         ' Init font
-        addressFont = New Font("Verdana", fontSizes(envelopeFormat, 2), FontStyle.Regular, GraphicsUnit.Point)
+        addressFont = New Font("Verdana", fontSizes(detectedSize, 2), FontStyle.Regular, GraphicsUnit.Point)
 
-        addressBoldFont = New Font("Verdana", fontSizes(envelopeFormat, 2), FontStyle.Bold, GraphicsUnit.Point)
+        addressBoldFont = New Font("Verdana", fontSizes(detectedSize, 2), FontStyle.Bold, GraphicsUnit.Point)
 
         ' Code digits fill 70% of the box height: 8 mm × 0.7 = 5.6 mm.
         indexFont = New Font("Verdana", toIndexHeight * 0.7F, FontStyle.Regular, GraphicsUnit.Millimeter)
 
-        labelFont = New Font(LabelFontName, fontSizes(envelopeFormat, 0), FontStyle.Italic, GraphicsUnit.Point)
-        smallLabelFont = New Font(LabelFontName, fontSizes(envelopeFormat, 1), FontStyle.Italic, GraphicsUnit.Point)
+        labelFont = New Font(LabelFontName, fontSizes(detectedSize, 0), FontStyle.Italic, GraphicsUnit.Point)
+        smallLabelFont = New Font(LabelFontName, fontSizes(detectedSize, 1), FontStyle.Italic, GraphicsUnit.Point)
 
         ' width of "Кому "
         Dim widthTo As Single
@@ -452,13 +449,13 @@ Friend Class EnvelopePrinter
         End If
 
         ' Sender or recipient name
-        name = CStr(IIf(isForm119, currentEnvelope.FromName, currentEnvelope.ToName))
+        name = If(isForm119, currentEnvelope.FromName, currentEnvelope.ToName)
 
         ' Sender or recipient address
-        address = CStr(IIf(isForm119, currentEnvelope.FromAddr, currentEnvelope.ToAddr))
+        address = If(isForm119, currentEnvelope.FromAddr, currentEnvelope.ToAddr)
 
         ' Envelope index
-        index = CStr(IIf(isForm119, currentEnvelope.FromIndex, currentEnvelope.ToIndex))
+        index = If(isForm119, currentEnvelope.FromIndex, currentEnvelope.ToIndex)
 
         ' print envelope index digits
         If Not (isForm119) OrElse pageNumber Mod 2 = 1 Then
@@ -516,7 +513,7 @@ Friend Class EnvelopePrinter
         If Not (isForm119) OrElse pageNumber Mod 2 = 1 Then
 
             ' width of the destination lines
-            toLineWidth = CSng(IIf(toLineLength > stampRight - fromLeft - toLeft, toLineLength, stampRight - fromLeft - toLeft))
+            toLineWidth = If(toLineLength > stampRight - fromLeft - toLeft, toLineLength, stampRight - fromLeft - toLeft)
 
             ' destination name
             str = name.Trim()
@@ -771,8 +768,6 @@ Friend Class EnvelopePrinter
         Dim digit As Integer
         Dim length As Integer
 
-        Dim arrayValue As New ArrayList
-
         Dim pt, prevPt As PointF
 
         length = 6
@@ -838,17 +833,15 @@ Friend Class EnvelopePrinter
         If (str = String.Empty) Then Return 0
 
         Dim length, lastBreak, pos As Integer
-        Dim prevWidth As Single
         Dim textWidth As Single = 0
 
         Dim x As Integer
         pos = 0
-        prevWidth = 0.0F
 
         ' line wrap characters
-        Dim breaknormal As String = "_-/\.,;:|?!])}>"
-        Dim breakand As String = "[({< "
-        Dim breakcontinue As String = vbCrLf
+        Dim breakAfter As String = "_-/\.,;:|?!])}>"
+        Dim breakBefore As String = "[({< "
+        Dim lineBreak As String = vbCrLf
 
         ' lastBreak = 0 means no segment has been accepted yet.
         lastBreak = 0
@@ -859,30 +852,26 @@ Friend Class EnvelopePrinter
         While textWidth <= maxWidth
 
             lastBreak = pos
-            prevWidth = textWidth
 
             ' A segment ends after a closing or punctuation character, or before an opening
             ' bracket, a space or a line break.
             For x = pos + 1 To length
                 pos = x
                 ' break after punctuation, before an opening bracket, a space or a line end
-                If breaknormal.IndexOf(str.Chars(x)) >= 0 OrElse (x < length AndAlso (breakand.IndexOf(str.Chars(x + 1)) >= 0 OrElse breakcontinue.IndexOf(str.Chars(x + 1)) >= 0)) Then
+                If breakAfter.IndexOf(str.Chars(x)) >= 0 OrElse (x < length AndAlso (breakBefore.IndexOf(str.Chars(x + 1)) >= 0 OrElse lineBreak.IndexOf(str.Chars(x + 1)) >= 0)) Then
                     Exit For
                 End If
             Next x
 
-            ' size of substring
-            Dim textSize As SizeF = gr.MeasureString(Left(str, pos + 1), font)
-
             ' A first segment wider than maxWidth is returned whole, so a long word overflows
             ' instead of being split.
-            textWidth = textSize.Width
+            textWidth = gr.MeasureString(Left(str, pos + 1), font).Width
 
             ' long word issue
             If (lastBreak = 0 AndAlso textWidth > maxWidth) Then Return pos + 1
 
             ' break at CR/LF (must go before space check)
-            If pos < length AndAlso textWidth <= maxWidth AndAlso breakcontinue.IndexOf(str.Chars(pos + 1)) >= 0 Then Return pos + 1
+            If pos < length AndAlso textWidth <= maxWidth AndAlso lineBreak.IndexOf(str.Chars(pos + 1)) >= 0 Then Return pos + 1
 
             ' too wide, return last break
             If (textWidth > maxWidth) Then Return lastBreak + 1
