@@ -23,12 +23,12 @@ Friend Class AppSettings
     End Function
 
     Friend Sub New()
-        Dim aKey As New StringBuilder
+        Dim keyPath As New StringBuilder
         ' The path is built from the assembly's company and product names, e.g.
         ' "SOFTWARE\<Company>\<Product>\1.0\PrintEnvelope\".
-        aKey.Append("SOFTWARE\").Append(Application.CompanyName)
-        aKey.Append("\").Append(Application.ProductName).Append("\1.0\").Append("PrintEnvelope").Append("\")
-        _registryPath = aKey.ToString
+        keyPath.Append("SOFTWARE\").Append(Application.CompanyName)
+        keyPath.Append("\").Append(Application.ProductName).Append("\1.0\").Append("PrintEnvelope").Append("\")
+        _registryPath = keyPath.ToString
         ' Loading here means the fields are filled, from the registry or from defaults, before any
         ' caller can read them.
         Load()

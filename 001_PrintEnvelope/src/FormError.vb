@@ -15,7 +15,7 @@ Public Class FormError
         ' Me.New() runs InitializeComponent first, so the controls exist before Text and Height
         ' are used.
         Me.New()
-        m_Exception = CType(Data, Exception)
+        m_Exception = Data
         Me.Text = "Ошибка — " & Application.ProductName
         Me.CenterToScreen()
         'Now get rid of the Details

@@ -27,9 +27,6 @@ Module PrinterHelper
         Dim phY As Integer = GetDeviceCaps(hdc, DeviceCap.PHYSICALOFFSETY)
         Dim lpgX As Integer = GetDeviceCaps(hdc, DeviceCap.LOGPIXELSX)
         Dim lpgY As Integer = GetDeviceCaps(hdc, DeviceCap.LOGPIXELSY)
-
-        Dim hres As Integer = GetDeviceCaps(hdc, DeviceCap.HORZRES)
-        Dim vres As Integer = GetDeviceCaps(hdc, DeviceCap.VERTRES)
         g.ReleaseHdc(hdc)
 
         ' Device pixels divided by dots per inch gives inches, e.g. 100 / 600 = 0.1667 in. A zero
